@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="DrugScheduleStatus.aspx.vb" Inherits="EMR_DrugScheduleStatus" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="DrugScheduleStatus.aspx.vb" Inherits="EMR_DrugScheduleStatus" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 <html xmlns="http://www.w3.org/1999/xhtml">
@@ -95,7 +95,7 @@
                     </div>
                 </div>
                 <div style="Display:none">                    
-                        <input id="optCurrent" type="radio" name="optCurrent" checked="checked"             
+                        <input id="optCurrent" type="radio" name="optCurrent" checked="true"             
 
 
                                                   runat ="server" /> <label for="optCurrent" style="cursor:pointer;">Current Medication</label>
@@ -257,7 +257,7 @@
                     <table id="tblButtons" cellpadding="0px;" cellspacing="0px;" border="0px;" style="float: right;">
                         <tr>
                             <td style="padding-right: 0px;padding-top:10px;">
-                                <button ID="btnClose" class="NewButton" style="width:100px;" accesskey="o" runat="server">
+                                <button ID="btnClose" type="button" onclick="window.close()" class="NewButton" style="width:100px;" accesskey="o" runat="server">
                         Close [Alt+O]</button>
                         <input type="button" id="btnLoadMed" runat ="server"  style="display:none;" />
                 </div>
