@@ -220,7 +220,7 @@
 
                                 <asp:Repeater ID="rptrPatDrgToGive" runat="server">
                                     <HeaderTemplate>
-                                        <table>
+                                        <tr><td colspan="16"><table>
                                     </HeaderTemplate>
                                     <ItemTemplate>
                                                     <tr 
@@ -243,7 +243,7 @@
                                                     </tr>
                                                 </ItemTemplate>
                                     <FooterTemplate>
-                                                    </table>
+                                                    </table></td></tr>
                                                 </FooterTemplate>
                                 </asp:Repeater>
 
