@@ -16,7 +16,7 @@ dotnet build "$ROOT/src/App.vbproj" -nologo -v q
 
 CLUSTER=$(pg_lsclusters -h | awk 'NR==1 {print $1, $2}')
 pg_ctlcluster $CLUSTER status >/dev/null || pg_ctlcluster $CLUSTER start
-cd /tmp
+cd /tmp  # a folder that the postgres user may read, for runuser
 runuser -u postgres -- psql -qtc "SELECT 1 FROM pg_roles WHERE rolname = 'emr'" | grep -q 1 ||
     runuser -u postgres -- psql -qc "CREATE ROLE emr LOGIN PASSWORD 'emr'"
 runuser -u postgres -- psql -qtc "SELECT 1 FROM pg_database WHERE datname = 'emr'" | grep -q 1 ||
