@@ -5,7 +5,7 @@ Namespace Cylaza.Mediware.CAS.Core
         ' The hospital's settings: the one row of hospital_settings.
         Public Function GetHospitalSettings() As HospitalSettingsDto
             Dim dto As New HospitalSettingsDto
-            dto.AutoDrugSChedule = CStr(GetDataTable("SELECT autodrugschedule FROM hospital_settings").Rows(0)("autodrugschedule"))
+            dto.AutoDrugSchedule = CStr(GetDataTable("SELECT autodrugschedule FROM hospital_settings").Rows(0)("autodrugschedule"))
             Return dto
         End Function
     End Class

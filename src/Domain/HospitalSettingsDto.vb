@@ -1,5 +1,5 @@
 Namespace Cylaza.Mediware.CAS.Domain
     Public Class HospitalSettingsDto
-        Public Property AutoDrugSChedule As String
+        Public Property AutoDrugSchedule As String
     End Class
 End Namespace

@@ -11,10 +11,7 @@ Partial Public Class EMR_DrugScheduleStatus
 
     Sub FillPatientInfo(ByVal PtNo As String)
         Dim objPatBLL As New PatientBLL
-        Dim DtPatient As DataTable = New DataTable
-        Dim genFn As New GenFunction
-
-        DtPatient = objPatBLL.GetPatientById(PtNo, "", "", "", "")
+        Dim DtPatient As DataTable = objPatBLL.GetPatientById(PtNo, "", "", "", "")
         ' With no matching row, every label keeps its markup content.
         If IsNothing(DtPatient) = False Then
             If DtPatient.Rows.Count > 0 Then
@@ -38,7 +35,7 @@ Partial Public Class EMR_DrugScheduleStatus
                 ' Gender is shown only when an age is present.
                 If IsDBNull(DtPatient.Rows(0).Item("PTAGE")) = False Then
                     divLbl_AgeGndr.InnerHtml = Server.HtmlEncode(CStr(DtPatient.Rows(0).Item("PTAGE")))
-                    divLbl_AgeGndr.InnerHtml = divLbl_AgeGndr.InnerHtml + "/ " + Server.HtmlEncode(genFn.GetGender(DtPatient.Rows(0).Item("PTC_SEX").ToString))
+                    divLbl_AgeGndr.InnerHtml = divLbl_AgeGndr.InnerHtml + "/ " + Server.HtmlEncode(_genFun.GetGender(DtPatient.Rows(0).Item("PTC_SEX").ToString))
                 End If
                 If IsDBNull(DtPatient.Rows(0).Item("PTD_DOB")) = False Then
                     divLbl_DOB.InnerHtml = Server.HtmlEncode(CStr(DtPatient.Rows(0).Item("PTD_DOB")))
@@ -57,11 +54,11 @@ Partial Public Class EMR_DrugScheduleStatus
         End If
     End Sub
     Sub FillPendingMedicineSchedule(ByVal IpNo As String)
-        Dim DtPendMed As New DataTable
+        Dim DtPendMed As DataTable
         Dim drgBLL As New DoctorsDrugScheduleStatusBLL
         Dim Pdc_Slno As String
         Dim rptDrug As Repeater
-        Dim DtPatDrg As New DataTable
+        Dim DtPatDrg As DataTable
         Dim i As Integer
         DtPendMed = drgBLL.GetDrugScheduledStatusForPatient(IpNo, "Y")
         If optCurrent.Checked = True Then
@@ -87,7 +84,7 @@ Partial Public Class EMR_DrugScheduleStatus
         ' repeater is bound. Rebinding rebuilds the inner repeaters, so every fill repeats this
         ' loop, with one GetPendingDrugStatus call per listed schedule.
         With rptrDrugScheduleList
-            For i = 0 To rptrDrugScheduleList.Items.Count - 1
+            For i = 0 To .Items.Count - 1
                 Pdc_Slno = CType(.Items(i).FindControl("hdnPatDrgSchMast_PdcSlno"), HtmlInputHidden).Value
                 rptDrug = CType(.Items(i).FindControl("rptrPatDrgToGive"), Repeater)
                 DtPatDrg = drgBLL.GetPendingDrugStatus(IpNo, Pdc_Slno)
@@ -101,10 +98,10 @@ Partial Public Class EMR_DrugScheduleStatus
         _genFun.CheckSession()
         ' Data loads only on the first request. Filter changes reload the list through btnLoadMed.
         If IsPostBack = False Then
-            Dim hospSetDto As New HospitalSettingsDto
+            Dim hospSetDto As HospitalSettingsDto
             Dim objSetBLL As New SettingsBLL
             hospSetDto = objSetBLL.GetHospitalSettings()
-            hdnAutoDrugSchedule.Value = hospSetDto.AutoDrugSChedule
+            hdnAutoDrugSchedule.Value = hospSetDto.AutoDrugSchedule
             FillPatientInfo(Request("PT_NO"))
             ' Only the exact value Y swaps the full details panel for the compact name and ID
             ' block.
@@ -122,17 +119,14 @@ Partial Public Class EMR_DrugScheduleStatus
         ' Header, footer and separator items lack these hidden fields. Reading them there would
         ' fail on a null control.
         If (item.ItemType = ListItemType.Item Or item.ItemType = ListItemType.AlternatingItem) Then
-            Dim iGiven As Integer = 0
             ' Val turns an empty or non-numeric count into 0, so such a row is shaded as not
             ' given.
-            iGiven = CInt(Val(CType(item.FindControl("hdnGivenCount"), HtmlInputHidden).Value))
+            Dim iGiven As Integer = CInt(Val(CType(item.FindControl("hdnGivenCount"), HtmlInputHidden).Value))
 
             Dim oTr As HtmlTableRow = CType(item.FindControl("trData"), HtmlTableRow)
             If Not IsNothing(oTr) Then
-                Dim strColor As String
-                strColor = "Wheat"
                 If iGiven <= 0 Then
-                    oTr.Style.Add(HtmlTextWriterStyle.BackgroundColor, strColor)
+                    oTr.Style.Add(HtmlTextWriterStyle.BackgroundColor, "Wheat")
                     oTr.Attributes.Add("title", "Not Given schedule")
 
                 End If
@@ -142,15 +136,10 @@ Partial Public Class EMR_DrugScheduleStatus
             If Val(CType(item.FindControl("hdnPending"), HtmlInputHidden).Value) = 0 And CType(item.FindControl("hdnCompleted"), HtmlInputHidden).Value = "N" Then
                 ' This is set after the wheat shading, so a row matching both ends up green with
                 ' the completed title.
-                Dim oTr1 As HtmlTableRow = CType(item.FindControl("trData"), HtmlTableRow)
-                If Not IsNothing(oTr1) Then
-                    Dim strColor As String
-                    strColor = "#bfe495"
-                    oTr1.Style.Add(HtmlTextWriterStyle.BackgroundColor, strColor)
-                    oTr1.Style.Add(HtmlTextWriterStyle.Color, "gray")
-
-
-                    oTr1.Attributes.Add("title", "Completed schedule")
+                If Not IsNothing(oTr) Then
+                    oTr.Style.Add(HtmlTextWriterStyle.BackgroundColor, "#bfe495")
+                    oTr.Style.Add(HtmlTextWriterStyle.Color, "gray")
+                    oTr.Attributes.Add("title", "Completed schedule")
 
                 End If
             End If
